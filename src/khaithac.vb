@@ -19,10 +19,8 @@ Public Class khaithac
 
         kieudulieu = "Cộng dồn "
         ' Months must be 1 to 12, the start year at least 2019 and the end year not before it.
-        ' Empty boxes leave 0, which fails here. A same-year range whose end month is before its
-        ' start month passes this check, but the loop then finds no months and the report is
-        ' empty.
-        If Wthangtu < 1 Or Wthangden < 1 Or Wthangtu > 12 Or Wthangden > 12 Or Wnamtu < 2019 Or Wnamden < Wnamtu Then
+        ' Empty boxes leave 0, which fails here.
+        If Wthangtu < 1 Or Wthangden < 1 Or Wthangtu > 12 Or Wthangden > 12 Or Wnamtu < 2019 Or Wnamden < Wnamtu Or (Wnamden = Wnamtu And Wthangden < Wthangtu) Then
             MsgBox("Xem lại kỳ thống kê!")
             Exit Sub
         End If

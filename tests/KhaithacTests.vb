@@ -94,6 +94,16 @@ Public Class KhaithacTests
     End Sub
 
     <Fact>
+    Public Sub Thuchien_RefusesAnEndMonthBeforeTheStartMonthOfTheSameYear()
+        folder.Run("data.mdb", "insert into haicap values (1, 2, 3, 4)")
+        folder.MonthFile("0421", "(3, 10, 20, 30)")
+        Period("5", "2021", "3", "2021")
+
+        Assert.Equal({"Xem lại kỳ thống kê!"}, Thuchien())
+        Assert.Equal(1, folder.Query("data.mdb", "select * from haicap").Rows.Count)
+    End Sub
+
+    <Fact>
     Public Sub PeriodBoxes_TakeDigitsOnly()
         Dim onKeyPress = GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         For Each box In {form.Ttuthang, form.Ttunam, form.Tdenthang, form.Tdennam}
