@@ -32,6 +32,7 @@ Partial Class khaithac
         Me.Tdennam = New System.Windows.Forms.TextBox()
         Me.Bthuchien = New System.Windows.Forms.Button()
         Me.Bthoat = New System.Windows.Forms.Button()
+        Me.Bkhaithac = New System.Windows.Forms.Button()
         Me.ReportViewer1 = New Microsoft.Reporting.WinForms.ReportViewer()
         Me.SuspendLayout()
         '
@@ -127,6 +128,16 @@ Partial Class khaithac
         Me.Bthoat.Text = "Thoát"
         Me.Bthoat.UseVisualStyleBackColor = True
         '
+        'Bkhaithac
+        '
+        Me.Bkhaithac.Location = New System.Drawing.Point(9, 196)
+        Me.Bkhaithac.Margin = New System.Windows.Forms.Padding(2)
+        Me.Bkhaithac.Name = "Bkhaithac"
+        Me.Bkhaithac.Size = New System.Drawing.Size(89, 31)
+        Me.Bkhaithac.TabIndex = 16
+        Me.Bkhaithac.Text = "Khai thác"
+        Me.Bkhaithac.UseVisualStyleBackColor = True
+        '
         'ReportViewer1
         '
         Me.ReportViewer1.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
@@ -144,6 +155,7 @@ Partial Class khaithac
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(906, 333)
         Me.Controls.Add(Me.ReportViewer1)
+        Me.Controls.Add(Me.Bkhaithac)
         Me.Controls.Add(Me.Bthoat)
         Me.Controls.Add(Me.Bthuchien)
         Me.Controls.Add(Me.Tdennam)
@@ -171,5 +183,6 @@ Partial Class khaithac
     Friend WithEvents Tdennam As System.Windows.Forms.TextBox
     Friend WithEvents Bthuchien As System.Windows.Forms.Button
     Friend WithEvents Bthoat As System.Windows.Forms.Button
+    Friend WithEvents Bkhaithac As System.Windows.Forms.Button
     Friend WithEvents ReportViewer1 As Microsoft.Reporting.WinForms.ReportViewer
 End Class

@@ -126,7 +126,7 @@ Public Class khaithac
         connectionHaiCap.Close()
     End Sub
 
-    Private Sub Bkhaithac_Click(sender As Object, e As EventArgs)
+    Private Sub Bkhaithac_Click(sender As Object, e As EventArgs) Handles Bkhaithac.Click
         _bang = "hdata"
         tracuu.ShowDialog()
     End Sub

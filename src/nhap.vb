@@ -167,6 +167,62 @@ Partial Public Class nhap
         InitializeComponent()
     End Sub
 
+    ''' <summary>
+    ''' Loads the record of _bang whose id is Tid's text; there is none for a new record. Each
+    ''' column but id, in order, gets a pair: Label1 shows the first column's name and TextBox1 its
+    ''' value, Label2 and TextBox2 the second's, and so on. The pairs past the last column are hidden.
+    ''' </summary>
+    Private Sub nhap_Load(sender As Object, e As EventArgs) Handles Me.Load
+        con.ConnectionString = _fdata
+        sql = "select * from " + _bang + " where id = ?"
+        Dim da As New OleDbDataAdapter(sql, con)
+        da.SelectCommand.Parameters.AddWithValue("?", Tid.Text)
+        da.Fill(ds)
+        da.Dispose()
+        slbg = ds.Tables(0).Rows.Count
+        bgmoi = slbg = 0
+
+        Dim socot As Integer = 0
+        For Each cot As DataColumn In ds.Tables(0).Columns
+            If cot.ColumnName <> "id" Then
+                socot += 1
+                Controls("Label" & socot).Text = cot.ColumnName
+                If Not bgmoi Then Controls("TextBox" & socot).Text = Convert.ToString(ds.Tables(0).Rows(CurrentRow)(cot))
+            End If
+        Next
+        For i = socot + 1 To 101
+            Controls("Label" & i).Visible = False
+            Controls("TextBox" & i).Visible = False
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Saves the boxes into _bang: into the record whose id is Tid, or into a new record when
+    ''' bgmoi. An empty box is saved as no value. Then the form closes.
+    ''' </summary>
+    Private Sub exitnow_Click(sender As Object, e As EventArgs) Handles exitnow.Click
+        Dim cot As New List(Of String)
+        For Each c As DataColumn In ds.Tables(0).Columns
+            If c.ColumnName <> "id" Then cot.Add("[" + c.ColumnName + "]")
+        Next
+        If bgmoi Then
+            sql = "insert into " + _bang + " (" + String.Join(", ", cot) + ") values (" + String.Join(", ", cot.Select(Function(c) "?")) + ")"
+        Else
+            sql = "update " + _bang + " set " + String.Join(" = ?, ", cot) + " = ? where id = ?"
+        End If
+        cmd = New OleDbCommand(sql, con)
+        For i = 1 To cot.Count
+            Dim giatri As String = Controls("TextBox" & i).Text
+            cmd.Parameters.AddWithValue("?", If(giatri = "", DBNull.Value, CObj(giatri)))
+        Next
+        If Not bgmoi Then cmd.Parameters.AddWithValue("?", Tid.Text)
+        con.Open()
+        cmd.ExecuteNonQuery()
+        con.Close()
+        cmd.Dispose()
+        Me.Close()
+    End Sub
+
     'Form overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
