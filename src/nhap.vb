@@ -180,7 +180,7 @@ Partial Public Class nhap
         da.Fill(ds)
         da.Dispose()
         slbg = ds.Tables(0).Rows.Count
-        bgmoi = slbg = 0
+        bgmoi = (slbg = 0)
 
         Dim socot As Integer = 0
         For Each cot As DataColumn In ds.Tables(0).Columns

@@ -102,6 +102,7 @@ Namespace Global.System.Data.OleDb
             End Try
         End Function
 
+        ' Nothing to release: each run's SQLite command is released when it has run.
         Public Sub Dispose() Implements IDisposable.Dispose
         End Sub
     End Class

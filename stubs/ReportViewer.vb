@@ -48,7 +48,8 @@ Namespace Global.Microsoft.Reporting.WinForms
 
         ' Like the real control, refuses a parameter that the report does not declare.
         Public Sub SetParameters(parameters As IEnumerable(Of ReportParameter))
-            Dim declared = Definition().Descendants(Definition().Name.Namespace + "ReportParameter").Select(Function(p) p.Attribute("Name").Value).ToList()
+            Dim report = Definition()
+            Dim declared = report.Descendants(report.Name.Namespace + "ReportParameter").Select(Function(p) p.Attribute("Name").Value).ToList()
             For Each parameter In parameters
                 If Not declared.Contains(parameter.Name) Then
                     Throw New ArgumentException("An attempt was made to set a report parameter '" + parameter.Name + "' that is not defined in this report.")
