@@ -1,6 +1,5 @@
 Imports System.Diagnostics
 Imports System.IO
-Imports Microsoft.Reporting.WinForms
 
 Public Class KhaithacTests
     Implements IDisposable
@@ -96,7 +95,6 @@ Public Class KhaithacTests
     <Fact>
     Public Sub Thuchien_RefusesAnEndMonthBeforeTheStartMonthOfTheSameYear()
         folder.Run("data.mdb", "insert into haicap values (1, 2, 3, 4)")
-        folder.MonthFile("0421", "(3, 10, 20, 30)")
         Period("5", "2021", "3", "2021")
 
         Assert.Equal({"Xem lại kỳ thống kê!"}, Thuchien())
