@@ -12,14 +12,14 @@ Public Class khaithac
         Dim Wthangden, Wnamden, Wthangtu, Wnamtu As Integer
         Dim Wkytu, Wkyden, Wdieukien As String
         Dim kieudulieu As String
-        If Ttunam.Text <> Nothing Then Wnamtu = Ttunam.Text
-        If Tdennam.Text <> Nothing Then Wnamden = Tdennam.Text
-        If Ttuthang.Text <> Nothing Then Wthangtu = Ttuthang.Text
-        If Tdenthang.Text <> Nothing Then Wthangden = Tdenthang.Text
+        If Ttunam.Text <> Nothing Then Integer.TryParse(Ttunam.Text, Wnamtu)
+        If Tdennam.Text <> Nothing Then Integer.TryParse(Tdennam.Text, Wnamden)
+        If Ttuthang.Text <> Nothing Then Integer.TryParse(Ttuthang.Text, Wthangtu)
+        If Tdenthang.Text <> Nothing Then Integer.TryParse(Tdenthang.Text, Wthangden)
 
         kieudulieu = "Cộng dồn "
         ' Months must be 1 to 12, the start year at least 2019 and the end year not before it.
-        ' Empty boxes leave 0, which fails here.
+        ' Empty boxes, and text that is not a whole number in Integer's range, leave 0, which fails here.
         If Wthangtu < 1 Or Wthangden < 1 Or Wthangtu > 12 Or Wthangden > 12 Or Wnamtu < 2019 Or Wnamden < Wnamtu Or (Wnamden = Wnamtu And Wthangden < Wthangtu) Then
             MsgBox("Xem lại kỳ thống kê!")
             Exit Sub
@@ -31,46 +31,49 @@ Public Class khaithac
 
         connectionHaiCap = New OleDbConnection(_fdata)
         connectionHaiCap.Open()
-        ' Empties the working table first, so months from an earlier run are not counted again.
-        Wkytu = "delete from haicap"
-        commandHaiCap = New OleDbCommand(Wkytu, connectionHaiCap)
-        commandHaiCap.ExecuteNonQuery()
+        Try
+            ' Empties the working table first, so months from an earlier run are not counted again.
+            Wkytu = "delete from haicap"
+            commandHaiCap = New OleDbCommand(Wkytu, connectionHaiCap)
+            commandHaiCap.ExecuteNonQuery()
 
-        Wdieukien = " True "
+            Wdieukien = " True "
 
-        Dim wfilehaicap As String = _thumuc + "data\" + "B" + _bieu
-        Dim dsnam, dsthang, dennam, denthang, iii, jjj As Integer
-        Dim wkylap, axon, asonam, asonamx As String
-        For dennam = Wnamtu To Wnamden
-            If dennam = Wnamtu Then dsthang = Wthangtu Else dsthang = 1
-            If dennam = Wnamden Then denthang = Wthangden Else denthang = 12
-            For iii = dsthang To denthang
-                wkylap = iii.ToString
-                ' Each file is named by a month-plus-year code, the month padded to two digits and
-                ' the year less 2000. For example, March 2021 gives "0321" and November 2020 gives
-                ' "1120", so the file is "B" + _bieu + "0321.t" + _xdonvi in the data folder.
-                asonam = Microsoft.VisualBasic.LTrim((dennam - 2000).ToString)
-                asonamx = wkylap & asonam
-                If iii < 10 Then
-                    wkylap = "0"
-                    axon = Microsoft.VisualBasic.LTrim((iii).ToString)
+            Dim wfilehaicap As String = _thumuc + "data\" + "B" + _bieu
+            Dim dsnam, dsthang, dennam, denthang, iii, jjj As Integer
+            Dim wkylap, axon, asonam, asonamx As String
+            For dennam = Wnamtu To Wnamden
+                If dennam = Wnamtu Then dsthang = Wthangtu Else dsthang = 1
+                If dennam = Wnamden Then denthang = Wthangden Else denthang = 12
+                For iii = dsthang To denthang
+                    wkylap = iii.ToString
+                    ' Each file is named by a month-plus-year code, the month padded to two digits and
+                    ' the year less 2000. For example, March 2021 gives "0321" and November 2020 gives
+                    ' "1120", so the file is "B" + _bieu + "0321.t" + _xdonvi in the data folder.
                     asonam = Microsoft.VisualBasic.LTrim((dennam - 2000).ToString)
-                    asonamx = wkylap & axon & asonam
-                End If
-                ' Months with no file are skipped without notice, so the total covers only the
-                ' files that exist.
-                If File.Exists(wfilehaicap + asonamx + ".t" + _xdonvi) Then
-                    ' The " True " condition copies every row. Because of select *, haicap must
-                    ' have the same columns in the same order as tdata.
-                    Wkytu = "INSERT INTO haicap select * from [tdata] in '" + wfilehaicap + asonamx + ".t" + _xdonvi + "' where " + Wdieukien + ""
-                    commandHaiCap = New OleDbCommand(Wkytu, connectionHaiCap)
-                    commandHaiCap.ExecuteNonQuery()
-                End If
+                    asonamx = wkylap & asonam
+                    If iii < 10 Then
+                        wkylap = "0"
+                        axon = Microsoft.VisualBasic.LTrim((iii).ToString)
+                        asonam = Microsoft.VisualBasic.LTrim((dennam - 2000).ToString)
+                        asonamx = wkylap & axon & asonam
+                    End If
+                    ' Months with no file are skipped without notice, so the total covers only the
+                    ' files that exist.
+                    If File.Exists(wfilehaicap + asonamx + ".t" + _xdonvi) Then
+                        ' The " True " condition copies every row. Because of select *, haicap must
+                        ' have the same columns in the same order as tdata.
+                        Wkytu = "INSERT INTO haicap select * from [tdata] in '" + wfilehaicap + asonamx + ".t" + _xdonvi + "' where " + Wdieukien + ""
+                        commandHaiCap = New OleDbCommand(Wkytu, connectionHaiCap)
+                        commandHaiCap.ExecuteNonQuery()
+                    End If
 
+                Next
             Next
-        Next
-        connectionHaiCap.Close()
-        commandHaiCap.Dispose()
+        Finally
+            connectionHaiCap.Close()
+            commandHaiCap.Dispose()
+        End Try
         _bang = "haicap"
 
         tbaocao()
@@ -80,50 +83,53 @@ Public Class khaithac
         Dim dtchung As New DataTable
         Dim dachung = New OleDb.OleDbDataAdapter("select * from nen" + _bieu, connectionHaiCap)
 
-        dachung.Fill(dtchung)
-        ReportViewer1.Reset()
+        Try
+            dachung.Fill(dtchung)
+            ReportViewer1.Reset()
 
-        ' 0 is ProcessingMode.Local, so the rdlc file is rendered in-process.
-        Me.ReportViewer1.ProcessingMode = 0
-        Me.ReportViewer1.LocalReport.DataSources.Clear()
+            ' 0 is ProcessingMode.Local, so the rdlc file is rendered in-process.
+            Me.ReportViewer1.ProcessingMode = 0
+            Me.ReportViewer1.LocalReport.DataSources.Clear()
 
-        Dim brr As New ReportDataSource()
-        ' "DataSet1" must match the dataset name inside bcchuan.rdlc.
-        Me.ReportViewer1.LocalReport.DataSources.Add(New ReportDataSource("DataSet1", dtchung))
-        Me.ReportViewer1.LocalReport.DataSources.Add(brr)
-        Me.ReportViewer1.LocalReport.ReportPath = _thumuc + "\b" + _bieu + "\" + "bcchuan.rdlc"
+            Dim brr As New ReportDataSource()
+            ' "DataSet1" must match the dataset name inside bcchuan.rdlc.
+            Me.ReportViewer1.LocalReport.DataSources.Add(New ReportDataSource("DataSet1", dtchung))
+            Me.ReportViewer1.LocalReport.DataSources.Add(brr)
+            Me.ReportViewer1.LocalReport.ReportPath = _thumuc + "\b" + _bieu + "\" + "bcchuan.rdlc"
 
-        ' Each name below must be declared in the rdlc, or SetParameters throws.
-        Dim NewReportParameter As New List(Of ReportParameter)
-        Dim NewReportParameter1 As ReportParameter = Nothing
-        NewReportParameter1 = New ReportParameter("tieude", _tenbieu)
-        NewReportParameter.Add(NewReportParameter1)
-        NewReportParameter1 = New ReportParameter("coquan", _xcoquan + " " + _xtendonvi)
-        NewReportParameter.Add(NewReportParameter1)
-        ' The period is built from the raw box text, not the parsed numbers.
-        NewReportParameter1 = New ReportParameter("thoigian", "Từ tháng " + Ttuthang.Text + "/" + Ttunam.Text + " đến tháng " & Tdenthang.Text & "/" & Tdennam.Text)
-        NewReportParameter.Add(NewReportParameter1)
-        NewReportParameter1 = New ReportParameter("bieuso", "Biểu số " & _bieu + "/" + "2019")
-        NewReportParameter.Add(NewReportParameter1)
-        NewReportParameter1 = New ReportParameter("nguoilap", _lapbieu)
-        NewReportParameter.Add(NewReportParameter1)
-        NewReportParameter1 = New ReportParameter("lanhdao", _lanhdao)
-        NewReportParameter.Add(NewReportParameter1)
-        NewReportParameter1 = New ReportParameter("tnguoilap", _tlapbieu)
-        NewReportParameter.Add(NewReportParameter1)
-        NewReportParameter1 = New ReportParameter("tlanhdao", _tlanhdao)
-        NewReportParameter.Add(NewReportParameter1)
-        NewReportParameter1 = New ReportParameter("ngayky", "")
-        NewReportParameter.Add(NewReportParameter1)
-        NewReportParameter1 = New ReportParameter("capbaocao", kieudulieu)
-        NewReportParameter.Add(NewReportParameter1)
+            ' Each name below must be declared in the rdlc, or SetParameters throws.
+            Dim NewReportParameter As New List(Of ReportParameter)
+            Dim NewReportParameter1 As ReportParameter = Nothing
+            NewReportParameter1 = New ReportParameter("tieude", _tenbieu)
+            NewReportParameter.Add(NewReportParameter1)
+            NewReportParameter1 = New ReportParameter("coquan", _xcoquan + " " + _xtendonvi)
+            NewReportParameter.Add(NewReportParameter1)
+            ' The period is built from the raw box text, not the parsed numbers.
+            NewReportParameter1 = New ReportParameter("thoigian", "Từ tháng " + Ttuthang.Text + "/" + Ttunam.Text + " đến tháng " & Tdenthang.Text & "/" & Tdennam.Text)
+            NewReportParameter.Add(NewReportParameter1)
+            NewReportParameter1 = New ReportParameter("bieuso", "Biểu số " & _bieu + "/" + "2019")
+            NewReportParameter.Add(NewReportParameter1)
+            NewReportParameter1 = New ReportParameter("nguoilap", _lapbieu)
+            NewReportParameter.Add(NewReportParameter1)
+            NewReportParameter1 = New ReportParameter("lanhdao", _lanhdao)
+            NewReportParameter.Add(NewReportParameter1)
+            NewReportParameter1 = New ReportParameter("tnguoilap", _tlapbieu)
+            NewReportParameter.Add(NewReportParameter1)
+            NewReportParameter1 = New ReportParameter("tlanhdao", _tlanhdao)
+            NewReportParameter.Add(NewReportParameter1)
+            NewReportParameter1 = New ReportParameter("ngayky", "")
+            NewReportParameter.Add(NewReportParameter1)
+            NewReportParameter1 = New ReportParameter("capbaocao", kieudulieu)
+            NewReportParameter.Add(NewReportParameter1)
 
-        Me.ReportViewer1.LocalReport.SetParameters(NewReportParameter)
-        Me.ReportViewer1.RefreshReport()
+            Me.ReportViewer1.LocalReport.SetParameters(NewReportParameter)
+            Me.ReportViewer1.RefreshReport()
 
-        dachung.Dispose()
-        commandHaiCap.Dispose()
-        connectionHaiCap.Close()
+        Finally
+            dachung.Dispose()
+            commandHaiCap.Dispose()
+            connectionHaiCap.Close()
+        End Try
     End Sub
 
     Private Sub Bkhaithac_Click(sender As Object, e As EventArgs) Handles Bkhaithac.Click
