@@ -87,8 +87,7 @@ Public Class khaithac
             dachung.Fill(dtchung)
             ReportViewer1.Reset()
 
-            ' 0 is ProcessingMode.Local, so the rdlc file is rendered in-process.
-            Me.ReportViewer1.ProcessingMode = 0
+            Me.ReportViewer1.ProcessingMode = ProcessingMode.Local
             Me.ReportViewer1.LocalReport.DataSources.Clear()
 
             Dim brr As New ReportDataSource()
