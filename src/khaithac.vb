@@ -10,7 +10,7 @@ Public Class khaithac
 
     Private Sub Bthuchien_Click(sender As Object, e As EventArgs) Handles Bthuchien.Click
         Dim Wthangden, Wnamden, Wthangtu, Wnamtu As Integer
-        Dim Wkytu, Wkyden, Wdieukien As String
+        Dim Wkytu, Wdieukien As String
         Dim kieudulieu As String
         If Ttunam.Text <> Nothing Then Integer.TryParse(Ttunam.Text, Wnamtu)
         If Tdennam.Text <> Nothing Then Integer.TryParse(Tdennam.Text, Wnamden)
@@ -25,11 +25,9 @@ Public Class khaithac
             Exit Sub
         End If
 
-        Dim connectionHaiCap As New OleDbConnection()
+        Dim connectionHaiCap As New OleDbConnection(_fdata)
         Dim commandHaiCap As New OleDbCommand()
-        Dim cdieukien As String = ""
 
-        connectionHaiCap = New OleDbConnection(_fdata)
         connectionHaiCap.Open()
         Try
             ' Empties the working table first, so months from an earlier run are not counted again.
@@ -40,8 +38,8 @@ Public Class khaithac
             Wdieukien = " True "
 
             Dim wfilehaicap As String = _thumuc + "data\" + "B" + _bieu
-            Dim dsnam, dsthang, dennam, denthang, iii, jjj As Integer
-            Dim wkylap, axon, asonam, asonamx As String
+            Dim dsthang, dennam, denthang, iii As Integer
+            Dim wkylap, asonam, asonamx As String
             For dennam = Wnamtu To Wnamden
                 If dennam = Wnamtu Then dsthang = Wthangtu Else dsthang = 1
                 If dennam = Wnamden Then denthang = Wthangden Else denthang = 12
@@ -50,20 +48,17 @@ Public Class khaithac
                     ' Each file is named by a month-plus-year code, the month padded to two digits and
                     ' the year less 2000. For example, March 2021 gives "0321" and November 2020 gives
                     ' "1120", so the file is "B" + _bieu + "0321.t" + _xdonvi in the data folder.
-                    asonam = Microsoft.VisualBasic.LTrim((dennam - 2000).ToString)
+                    asonam = (dennam - 2000).ToString
                     asonamx = wkylap & asonam
                     If iii < 10 Then
-                        wkylap = "0"
-                        axon = Microsoft.VisualBasic.LTrim((iii).ToString)
-                        asonam = Microsoft.VisualBasic.LTrim((dennam - 2000).ToString)
-                        asonamx = wkylap & axon & asonam
+                        asonamx = "0" & wkylap & asonam
                     End If
                     ' Months with no file are skipped without notice, so the total covers only the
                     ' files that exist.
                     If File.Exists(wfilehaicap + asonamx + ".t" + _xdonvi) Then
                         ' The " True " condition copies every row. Because of select *, haicap must
                         ' have the same columns in the same order as tdata.
-                        Wkytu = "INSERT INTO haicap select * from [tdata] in '" + wfilehaicap + asonamx + ".t" + _xdonvi + "' where " + Wdieukien + ""
+                        Wkytu = "INSERT INTO haicap select * from [tdata] in '" + wfilehaicap + asonamx + ".t" + _xdonvi + "' where " + Wdieukien
                         commandHaiCap = New OleDbCommand(Wkytu, connectionHaiCap)
                         commandHaiCap.ExecuteNonQuery()
                     End If
@@ -81,7 +76,7 @@ Public Class khaithac
         connectionHaiCap.ConnectionString = _fchung
         connectionHaiCap.Open()
         Dim dtchung As New DataTable
-        Dim dachung = New OleDb.OleDbDataAdapter("select * from nen" + _bieu, connectionHaiCap)
+        Dim dachung As New OleDbDataAdapter("select * from nen" + _bieu, connectionHaiCap)
 
         Try
             dachung.Fill(dtchung)
@@ -90,16 +85,14 @@ Public Class khaithac
             Me.ReportViewer1.ProcessingMode = ProcessingMode.Local
             Me.ReportViewer1.LocalReport.DataSources.Clear()
 
-            Dim brr As New ReportDataSource()
             ' "DataSet1" must match the dataset name inside bcchuan.rdlc.
             Me.ReportViewer1.LocalReport.DataSources.Add(New ReportDataSource("DataSet1", dtchung))
-            Me.ReportViewer1.LocalReport.DataSources.Add(brr)
+            Me.ReportViewer1.LocalReport.DataSources.Add(New ReportDataSource())
             Me.ReportViewer1.LocalReport.ReportPath = _thumuc + "\b" + _bieu + "\" + "bcchuan.rdlc"
 
             ' Each name below must be declared in the rdlc, or SetParameters throws.
             Dim NewReportParameter As New List(Of ReportParameter)
-            Dim NewReportParameter1 As ReportParameter = Nothing
-            NewReportParameter1 = New ReportParameter("tieude", _tenbieu)
+            Dim NewReportParameter1 As New ReportParameter("tieude", _tenbieu)
             NewReportParameter.Add(NewReportParameter1)
             NewReportParameter1 = New ReportParameter("coquan", _xcoquan + " " + _xtendonvi)
             NewReportParameter.Add(NewReportParameter1)
