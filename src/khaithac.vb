@@ -10,7 +10,7 @@ Public Class khaithac
 
     Private Sub Bthuchien_Click(sender As Object, e As EventArgs) Handles Bthuchien.Click
         Dim Wthangden, Wnamden, Wthangtu, Wnamtu As Integer
-        Dim Wkytu, Wdieukien As String
+        Dim Wsql, Wdieukien As String
         Dim kieudulieu As String
         If Ttunam.Text <> Nothing Then Integer.TryParse(Ttunam.Text, Wnamtu)
         If Tdennam.Text <> Nothing Then Integer.TryParse(Tdennam.Text, Wnamden)
@@ -31,26 +31,26 @@ Public Class khaithac
         connectionHaiCap.Open()
         Try
             ' Empties the working table first, so months from an earlier run are not counted again.
-            Wkytu = "delete from haicap"
-            commandHaiCap = New OleDbCommand(Wkytu, connectionHaiCap)
+            Wsql = "delete from haicap"
+            commandHaiCap = New OleDbCommand(Wsql, connectionHaiCap)
             commandHaiCap.ExecuteNonQuery()
 
             Wdieukien = " True "
 
             Dim wfilehaicap As String = _thumuc + "data\" + "B" + _bieu
-            Dim dsthang, dennam, denthang, iii As Integer
+            Dim tuthang, nam, denthang, thang As Integer
             Dim wkylap, asonam, asonamx As String
-            For dennam = Wnamtu To Wnamden
-                If dennam = Wnamtu Then dsthang = Wthangtu Else dsthang = 1
-                If dennam = Wnamden Then denthang = Wthangden Else denthang = 12
-                For iii = dsthang To denthang
-                    wkylap = iii.ToString
+            For nam = Wnamtu To Wnamden
+                If nam = Wnamtu Then tuthang = Wthangtu Else tuthang = 1
+                If nam = Wnamden Then denthang = Wthangden Else denthang = 12
+                For thang = tuthang To denthang
+                    wkylap = thang.ToString
                     ' Each file is named by a month-plus-year code, the month padded to two digits and
                     ' the year less 2000. For example, March 2021 gives "0321" and November 2020 gives
                     ' "1120", so the file is "B" + _bieu + "0321.t" + _xdonvi in the data folder.
-                    asonam = (dennam - 2000).ToString
+                    asonam = (nam - 2000).ToString
                     asonamx = wkylap & asonam
-                    If iii < 10 Then
+                    If thang < 10 Then
                         asonamx = "0" & wkylap & asonam
                     End If
                     ' Months with no file are skipped without notice, so the total covers only the
@@ -58,8 +58,8 @@ Public Class khaithac
                     If File.Exists(wfilehaicap + asonamx + ".t" + _xdonvi) Then
                         ' The " True " condition copies every row. Because of select *, haicap must
                         ' have the same columns in the same order as tdata.
-                        Wkytu = "INSERT INTO haicap select * from [tdata] in '" + wfilehaicap + asonamx + ".t" + _xdonvi + "' where " + Wdieukien
-                        commandHaiCap = New OleDbCommand(Wkytu, connectionHaiCap)
+                        Wsql = "INSERT INTO haicap select * from [tdata] in '" + wfilehaicap + asonamx + ".t" + _xdonvi + "' where " + Wdieukien
+                        commandHaiCap = New OleDbCommand(Wsql, connectionHaiCap)
                         commandHaiCap.ExecuteNonQuery()
                     End If
 
@@ -91,30 +91,20 @@ Public Class khaithac
             Me.ReportViewer1.LocalReport.ReportPath = _thumuc + "\b" + _bieu + "\" + "bcchuan.rdlc"
 
             ' Each name below must be declared in the rdlc, or SetParameters throws.
-            Dim NewReportParameter As New List(Of ReportParameter)
-            Dim NewReportParameter1 As New ReportParameter("tieude", _tenbieu)
-            NewReportParameter.Add(NewReportParameter1)
-            NewReportParameter1 = New ReportParameter("coquan", _xcoquan + " " + _xtendonvi)
-            NewReportParameter.Add(NewReportParameter1)
+            Dim parameters As New List(Of ReportParameter)
+            parameters.Add(New ReportParameter("tieude", _tenbieu))
+            parameters.Add(New ReportParameter("coquan", _xcoquan + " " + _xtendonvi))
             ' The period is built from the raw box text, not the parsed numbers.
-            NewReportParameter1 = New ReportParameter("thoigian", "Từ tháng " + Ttuthang.Text + "/" + Ttunam.Text + " đến tháng " & Tdenthang.Text & "/" & Tdennam.Text)
-            NewReportParameter.Add(NewReportParameter1)
-            NewReportParameter1 = New ReportParameter("bieuso", "Biểu số " & _bieu + "/" + "2019")
-            NewReportParameter.Add(NewReportParameter1)
-            NewReportParameter1 = New ReportParameter("nguoilap", _lapbieu)
-            NewReportParameter.Add(NewReportParameter1)
-            NewReportParameter1 = New ReportParameter("lanhdao", _lanhdao)
-            NewReportParameter.Add(NewReportParameter1)
-            NewReportParameter1 = New ReportParameter("tnguoilap", _tlapbieu)
-            NewReportParameter.Add(NewReportParameter1)
-            NewReportParameter1 = New ReportParameter("tlanhdao", _tlanhdao)
-            NewReportParameter.Add(NewReportParameter1)
-            NewReportParameter1 = New ReportParameter("ngayky", "")
-            NewReportParameter.Add(NewReportParameter1)
-            NewReportParameter1 = New ReportParameter("capbaocao", kieudulieu)
-            NewReportParameter.Add(NewReportParameter1)
+            parameters.Add(New ReportParameter("thoigian", "Từ tháng " + Ttuthang.Text + "/" + Ttunam.Text + " đến tháng " & Tdenthang.Text & "/" & Tdennam.Text))
+            parameters.Add(New ReportParameter("bieuso", "Biểu số " & _bieu + "/" + "2019"))
+            parameters.Add(New ReportParameter("nguoilap", _lapbieu))
+            parameters.Add(New ReportParameter("lanhdao", _lanhdao))
+            parameters.Add(New ReportParameter("tnguoilap", _tlapbieu))
+            parameters.Add(New ReportParameter("tlanhdao", _tlanhdao))
+            parameters.Add(New ReportParameter("ngayky", ""))
+            parameters.Add(New ReportParameter("capbaocao", kieudulieu))
 
-            Me.ReportViewer1.LocalReport.SetParameters(NewReportParameter)
+            Me.ReportViewer1.LocalReport.SetParameters(parameters)
             Me.ReportViewer1.RefreshReport()
 
         Finally
@@ -134,7 +124,7 @@ Public Class khaithac
     End Sub
 
     Private Sub Ttuthang_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Ttuthang.KeyPress
-        ' Accept only numberic
+        ' Accept only digits
         If e.KeyChar <> ControlChars.Back Then
             ' Backspace passes so the field can still be edited.
             If Char.IsNumber(e.KeyChar) = False Then
@@ -144,7 +134,7 @@ Public Class khaithac
     End Sub
 
     Private Sub Ttunam_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Ttunam.KeyPress
-        ' Accept only numberic
+        ' Accept only digits
         If e.KeyChar <> ControlChars.Back Then
             If Char.IsNumber(e.KeyChar) = False Then
                 e.Handled = True
@@ -153,7 +143,7 @@ Public Class khaithac
     End Sub
 
     Private Sub Tdenthang_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Tdenthang.KeyPress
-        ' Accept only numberic
+        ' Accept only digits
         If e.KeyChar <> ControlChars.Back Then
             If Char.IsNumber(e.KeyChar) = False Then
                 e.Handled = True
@@ -162,7 +152,7 @@ Public Class khaithac
     End Sub
 
     Private Sub Tdennam_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Tdennam.KeyPress
-        ' Accept only numberic
+        ' Accept only digits
         If e.KeyChar <> ControlChars.Back Then
             If Char.IsNumber(e.KeyChar) = False Then
                 e.Handled = True
