@@ -6,12 +6,6 @@ Partial Public Class nhap
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 
-    ''' <summary>
-    ''' These fields only hold references; each stays Nothing until InitializeComponent assigns it.
-    ''' Friend lets other code in the same assembly reach the controls directly. WithEvents lets
-    ''' methods attach with Handles clauses, so renaming or removing a field breaks every Handles
-    ''' clause that names it.
-    ''' </summary>
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
     Friend WithEvents TextBox2 As System.Windows.Forms.TextBox
@@ -48,11 +42,6 @@ Partial Public Class nhap
     Friend WithEvents Label17 As System.Windows.Forms.Label
     Friend WithEvents TextBox18 As System.Windows.Forms.TextBox
     Friend WithEvents Label18 As System.Windows.Forms.Label
-    ''' <summary>
-    ''' The text box and label numbers are separate sequences, and the order of declaration does not
-    ''' pair a box with a label. The same number on a box and a label does not mean they sit
-    ''' together on the form.
-    ''' </summary>
     Friend WithEvents TextBox19 As System.Windows.Forms.TextBox
     Friend WithEvents TextBox20 As System.Windows.Forms.TextBox
     Friend WithEvents TextBox21 As System.Windows.Forms.TextBox
@@ -134,36 +123,14 @@ Partial Public Class nhap
     Friend WithEvents Label100 As System.Windows.Forms.Label
     Friend WithEvents TextBox101 As System.Windows.Forms.TextBox
     Friend WithEvents Label101 As System.Windows.Forms.Label
-    ''' <summary>
-    ''' Any Handles clause for this button depends on the field staying declared WithEvents under
-    ''' this name.
-    ''' </summary>
     Friend WithEvents exitnow As System.Windows.Forms.Button
     Friend WithEvents Tid As System.Windows.Forms.TextBox
 
-    ''' <summary>
-    ''' Class-level Dim makes these Private to the form, and they last as long as the form instance
-    ''' does. The DataSet is created empty with the form, so it has no tables until something fills
-    ''' it. CurrentRow starts at 0 by the Integer default. Row 0 exists only when the table has at
-    ''' least one row, and on an empty table Rows(CurrentRow) throws. sql starts as Nothing. bgmoi
-    ''' starts False and slbg starts at 0, so code that reads them before any assignment sees those
-    ''' values.
-    ''' </summary>
     Dim ds As New DataSet, CurrentRow As Integer, sql As String, bgmoi As Boolean = False
-    ''' <summary>
-    ''' cmd is only declared, so it is Nothing until an OleDbCommand is assigned, and touching its
-    ''' members before that throws NullReferenceException. con is created with no connection string.
-    ''' Opening it before ConnectionString is set throws InvalidOperationException. The one
-    ''' connection object is shared by everything in the form.
-    ''' </summary>
-    Dim cmd As OleDb.OleDbCommand, con As New OleDbConnection, slbg As Integer = 0
+    Dim cmd As OleDbCommand, con As New OleDbConnection, slbg As Integer = 0
 
-    ''' <summary>
-    ''' InitializeComponent must run before anything else in the constructor. Until it has run,
-    ''' every control field above is Nothing, so any setup code that touches a control has to go
-    ''' after this call.
-    ''' </summary>
     Public Sub New()
+        ' This call is required by the designer.
         InitializeComponent()
     End Sub
 
@@ -226,20 +193,11 @@ Partial Public Class nhap
     'Form overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
-        ' The Try/Finally makes MyBase.Dispose run even when disposing the component container
-        ' throws. Without it, the form's own handle and child controls would not be released on
-        ' that path.
         Try
-            ' The container is released only on an explicit Dispose. When disposing is False the
-            ' call comes from finalization, where other managed objects may already be gone. The
-            ' container can also be Nothing when the form holds no components that need it, hence
-            ' the check.
             If disposing AndAlso components IsNot Nothing Then
                 components.Dispose()
             End If
         Finally
-            ' The base call has to come last, so the form's own cleanup finishes before the base
-            ' class releases the window handle and child controls.
             MyBase.Dispose(disposing)
         End Try
     End Sub
