@@ -10,7 +10,6 @@ Namespace Global.Microsoft.Reporting.WinForms
 
     Public Enum ProcessingMode
         Local
-        Remote
     End Enum
 
     Public Class ReportDataSource
